@@ -1,0 +1,60 @@
+' Builds the page's Win32 string resource (TYPE 101) from the plain page text.
+' Usage: PageRes designer.vb page.txt out.res
+' The page text holds each piece after a line "#piece OFFSET"; the newline before a marker line
+' ends the piece. Each piece is laid at its offset and padded with spaces to the size that the
+' designer gives it; a piece longer than its size, or one the designer does not name, fails the build.
+Imports System.IO
+Imports System.Text
+Imports System.Text.RegularExpressions
+
+Module Program
+
+    Function Main(args As String()) As Integer
+        Dim sizes As New SortedDictionary(Of Integer, Integer)
+        For Each m As Match In Regex.Matches(File.ReadAllText(args(0)), "(?:CreateResourceBasedLiteralControl\(|WriteUTF8ResourceString\(writer, )(\d+), (\d+), True\)")
+            sizes(CInt(m.Groups(1).Value)) = CInt(m.Groups(2).Value)
+        Next
+        Dim total As Integer = 0
+        For Each piece In sizes
+            total = Math.Max(total, piece.Key + piece.Value)
+        Next
+        Dim data(total - 1) As Byte
+        For i = 0 To total - 1
+            data(i) = AscW(" "c)
+        Next
+
+        Dim pieces = Regex.Split(File.ReadAllText(args(1)).Replace(vbCrLf, vbLf), "(?:^|\n)#piece (\d+)\n")
+        Dim errors As Integer = 0
+        For i = 1 To pieces.Length - 2 Step 2
+            Dim offset = CInt(pieces(i))
+            Dim text = Encoding.ASCII.GetBytes(pieces(i + 1))
+            If Not sizes.ContainsKey(offset) Then
+                Console.Error.WriteLine("error: the designer has no piece at offset " & offset)
+                errors += 1
+            ElseIf text.Length > sizes(offset) Then
+                Console.Error.WriteLine("error: piece " & offset & " is " & text.Length & " bytes, more than its size " & sizes(offset))
+                errors += 1
+            Else
+                Array.Copy(text, 0, data, offset, text.Length)
+            End If
+        Next
+        If errors > 0 Then Return 1
+
+        Using output As New BinaryWriter(File.Create(args(2)))
+            output.Write(0) : output.Write(32)
+            output.Write(&HFFFF) : output.Write(&HFFFF)
+            output.Write(0) : output.Write(0) : output.Write(0) : output.Write(0)
+            output.Write(data.Length) : output.Write(32)
+            output.Write(CUShort(&HFFFF)) : output.Write(CUShort(101))
+            output.Write(CUShort(&HFFFF)) : output.Write(CUShort(101))
+            output.Write(0) : output.Write(CUShort(&H30)) : output.Write(CUShort(0))
+            output.Write(0) : output.Write(0)
+            output.Write(data)
+            For i = 1 To (4 - data.Length Mod 4) Mod 4
+                output.Write(CByte(0))
+            Next
+        End Using
+        Return 0
+    End Function
+
+End Module
