@@ -20,7 +20,7 @@ Public Class GenFunction
         ScriptManager.RegisterStartupScript(page, page.GetType(), Guid.NewGuid().ToString(), script, True)
     End Sub
 
-    ' Reads a date in the given format; False (and the date untouched) when it is not one.
+    ' Reads a date in the given format; False when it is not one.
     Public Function ConvertToDate(text As String, ByRef value As DateTime, format As String) As Boolean
         Return DateTime.TryParseExact(text, format, CultureInfo.InvariantCulture, DateTimeStyles.None, value)
     End Function

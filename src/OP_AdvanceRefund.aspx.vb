@@ -207,6 +207,8 @@ Public Class OP_AdvanceRefund
 
             If Request("Module") = "OP" Then
                 counterCode = Session("OpCounter").ToString()
+            ElseIf Request("Module") = "IP" Then
+                counterCode = Session("IpCounter").ToString()
             ElseIf Request("Module") = "BL" Then
                 counterCode = Session("CounterCode").ToString()
             ElseIf Request("Module") = "PB" Then
@@ -961,7 +963,7 @@ Public Class OP_AdvanceRefund
                     Exit Sub
                 End If
 
-                If InstrumentDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) < Date.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) Then
+                If InstrumentDate < Date.Today Then
 
                     _genFun.RunScript(Me, "$('#divconfirmation').html('Cheque date is not current date. Are you sure to continue?');", False)
                     _genFun.RunScript(Me, "ShowExpirecheqdate();", False)

@@ -46,7 +46,7 @@ Public Class Site
         Dim fields As New Dictionary(Of String, String)
         For Each input As Match In Regex.Matches(page, "<input [^>]*>")
             Dim name = Regex.Match(input.Value, "name=""([^""]+)""").Groups(1).Value
-            If name <> "" AndAlso Not input.Value.Contains("type=""button""") Then
+            If name <> "" AndAlso Not input.Value.Contains("type=""button""") AndAlso Not input.Value.Contains("disabled=") Then
                 fields(name) = HttpUtility.HtmlDecode(Regex.Match(input.Value, "value=""([^""]*)""").Groups(1).Value)
             End If
         Next
@@ -87,6 +87,18 @@ Public Class Db
         Value("INSERT INTO patient (pt_no, ptc_name, ptc_sex, ptn_yearage, ptc_loadd1, ptc_mobile) VALUES (@p0, 'Test Patient ' || @p0, 'F', 30, '1 Test Street', '9000000000')", ptNo)
         Value("INSERT INTO advance (ar_slno, ar_no, ard_date, pt_no, mh_code, cn_code, arn_amount, arn_cash, arc_description) VALUES (@p0, @p1, current_date, @p2, @p3, 'OPC', @p4, @p4, 'Test advance')", "A" & ptNo, advNo, ptNo, hoCode, amount)
         Return "A" & ptNo
+    End Function
+
+    ' A six-digit advance number not used yet.
+    Public Shared Function NewAdvanceNo() As String
+        Return CInt(Value("SELECT COALESCE(MAX(CAST(ar_no AS integer)), 0) + 1 FROM advance")).ToString("000000")
+    End Function
+
+    ' A refund of the advance, saved earlier today at the OP counter; returns its RFC_SLNO.
+    Public Shared Function AddRefund(arSlno As String, amount As Decimal, Optional cancelled As String = "N") As String
+        Dim slno = "R" & Site.Unique()
+        Value("INSERT INTO refund (rfc_slno, rf_no, rfd_date, ar_slno, mh_code, cn_code, us_code, rfn_amt, rfc_cacr, rfc_finyear, rfc_cancel) VALUES (@p0, (SELECT LPAD((COALESCE(MAX(CAST(rf_no AS integer)), 0) + 1)::text, 6, '0') FROM refund), now() - interval '1 minute', @p1, '01', 'OPC', 'CASH1', @p2, 'C', '2627', @p3)", slno, arSlno, amount, cancelled)
+        Return slno
     End Function
 
 End Class

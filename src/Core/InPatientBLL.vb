@@ -6,7 +6,7 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ' The patient's current admission, or "N".
         Public Function GetCurrentIpNumber(ptno As String, hocode As String) As String
-            Throw New NotImplementedException()
+            Return If(DataAccess.GetValue("SELECT ip_no FROM admission WHERE pt_no = @p0 AND mh_code = @p1 AND ipd_discharge IS NULL ORDER BY ipd_admit DESC LIMIT 1", ptno, hocode)?.ToString(), "N")
         End Function
 
     End Class

@@ -20,7 +20,7 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ' The bank of a swiping machine.
         Public Function GetDefaultSwipemachine(swcode As String) As String
-            Throw New NotImplementedException()
+            Return If(DataAccess.GetValue("SELECT bkc_code FROM swipemachine WHERE sw_code = @p0", swcode)?.ToString(), "")
         End Function
 
     End Class
