@@ -2,7 +2,9 @@
 ' Usage: PageRes designer.vb page.txt out.res
 ' The page text holds each piece after a line "#piece OFFSET"; the newline before a marker line
 ' ends the piece. Each piece is laid at its offset and padded with spaces to the size that the
-' designer gives it; a piece longer than its size, or one the designer does not name, fails the build.
+' designer gives it: the spaces go in at the start of the piece's last line, so that its last
+' characters stay next to the value the page writes after it. A piece longer than its size, or one
+' the designer does not name, fails the build.
 Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -28,6 +30,9 @@ Module Program
         For i = 1 To pieces.Length - 2 Step 2
             Dim offset = CInt(pieces(i))
             Dim text = Encoding.ASCII.GetBytes(pieces(i + 1))
+            If sizes.ContainsKey(offset) AndAlso text.Length < sizes(offset) Then
+                text = Encoding.ASCII.GetBytes(pieces(i + 1).Insert(pieces(i + 1).LastIndexOf(vbLf) + 1, New String(" "c, sizes(offset) - text.Length)))
+            End If
             If Not sizes.ContainsKey(offset) Then
                 Console.Error.WriteLine("error: the designer has no piece at offset " & offset)
                 errors += 1
