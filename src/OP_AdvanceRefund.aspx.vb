@@ -196,12 +196,12 @@ Public Class OP_AdvanceRefund
                 End If
 
 
+                advamt.InnerText = 0
+                balamt.InnerText = 0
+
                 If Request("rfslno") <> "" Then
                     LoadRefund(Request("rfslno").ToString)
                 End If
-
-                advamt.InnerText = 0
-                balamt.InnerText = 0
 
             End If
 

@@ -17,6 +17,7 @@ Public Class CancelTests
 
         Dim page = browser.GetPage(Screen(rfslno))
         Assert.Contains("value=""250.00""", page)
+        Assert.Matches("id=""balamt""[^>]*>750.00<", page)
         Assert.Contains("value=""" & rfslno & """", page)
         Assert.Contains("id=""btDelete""", page)
         Assert.DoesNotContain(">Cancelled</label>", page)

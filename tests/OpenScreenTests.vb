@@ -20,6 +20,7 @@ Public Class OpenScreenTests
         Assert.Contains("<option value=""" & code & "," & code & """>Machine " & code & "</option>", page)
         Assert.Contains("<option value=""" & code & """>Authority " & code & "</option>", page)
         Assert.Contains("id=""btSave""", page)
+        Assert.Contains("paramData.hocode = '01';", page)
     End Sub
 
     <Fact>
