@@ -48,9 +48,13 @@ Public Class LookupTests
     Public Sub WhereRequestsAreRequiredTheRefundWaitsForAnApprovedRequest()
         Dim hoCode = "H" & Site.Unique().Substring(0, 5)
         Db.Value("INSERT INTO hospital (mh_code, mhc_name, advancerefundreq) VALUES (@p0, 'Request hospital', 'Y')", hoCode)
+        Db.Value("INSERT INTO userrights (us_code, mh_code, urc_module, urc_menuid, urc_add) VALUES ('CASH1', @p0, 'OP', 'ADVANCEREFUND', 'Y')", hoCode)
         Dim advNo = Db.NewAdvanceNo()
         Dim arSlno = Db.AddAdvance(advNo, 800, hoCode)
         Dim browser As New Site("CASH1", hoCode)
+        Dim page = browser.GetPage("/OP/AdvanceRefund.aspx?Module=OP")
+        Assert.Matches("id=""btSave""[^>]*disabled", page)
+        Assert.Matches("name=""txtadvanceID""[^>]*disabled", page)
 
         Assert.Equal("Refund request required for refund", GetAdvance(browser, advNo, hoCode:=hoCode)("msg"))
 

@@ -21,6 +21,9 @@ Public Class OpenScreenTests
         Assert.Contains("<option value=""" & code & """>Authority " & code & "</option>", page)
         Assert.Contains("id=""btSave""", page)
         Assert.Contains("paramData.hocode = '01';", page)
+        Dim yy = DateTime.Today.Year Mod 100
+        Assert.Contains("id=""hdnFinYear"" type=""hidden"" value=""" & If(DateTime.Today.Month >= 4, yy & (yy + 1), (yy - 1) & yy) & """", page)
+        Assert.Contains("id=""hidDecimal"" type=""hidden"" value=""2""", page)
     End Sub
 
     <Fact>

@@ -42,13 +42,14 @@ Public Class SaveTests
         Dim arSlno = Db.AddAdvance(advNo, 1000)
         Dim browser As New Site()
         Dim page = browser.GetPage(Screen)
+        Db.Value("INSERT INTO admission (ip_no, pt_no, mh_code, ipd_admit, ipd_discharge) VALUES (@p0, @p1, '01', now() - interval '9 days', now() - interval '2 days')", "IP" & arSlno, "T" & arSlno.Substring(2))
         Dim refNo = CInt(Db.Value("SELECT COALESCE(MAX(CAST(rf_no AS integer)), 0) + 1 FROM refund WHERE mh_code = '01'")).ToString("000000")
 
         Dim saved = browser.PostBack(Screen, page, "btnadvsav", Entry(advNo, arSlno, "400.00", "S"))
 
         Assert.Contains("Do you want to print?", saved)
         Assert.Contains(">" & (CInt(refNo) + 1).ToString("000000") & "</label>", saved)
-        Assert.Equal(400D, CDec(Db.Value("SELECT rfn_amt FROM refund WHERE ar_slno = @p0 AND rf_no = @p1 AND cn_code = 'OPC' AND rfc_slno LIKE '01%'", arSlno, refNo)))
+        Assert.Equal(400D, CDec(Db.Value("SELECT rfn_amt FROM refund WHERE ar_slno = @p0 AND rf_no = @p1 AND cn_code = 'OPC' AND rfc_slno LIKE '01%' AND ip_no = 'IP' || @p0", arSlno, refNo)))
         Dim after = browser.PageMethod("GetAdvance", New Dictionary(Of String, String) From {
             {"adno", ""}, {"ardDate", ""}, {"arSlno", arSlno}, {"hocode", "01"}, {"module", "OP"}, {"mode", ""}, {"RRCSlno", ""}})
         Assert.Equal("600.00", after("balamt"))
