@@ -32,6 +32,24 @@ Public Class CancelTests
     End Sub
 
     <Fact>
+    Public Sub ACardRefundIsSavedAndOpensWithItsSwipingMachine()
+        Dim advNo = Db.NewAdvanceNo()
+        Dim arSlno = Db.AddAdvance(advNo, 1000)
+        Dim browser As New Site()
+        Dim entry As New Dictionary(Of String, String) From {
+            {"txtadvanceID", advNo}, {"hdnarslno", arSlno}, {"hidPtno", "T" & arSlno.Substring(2)}, {"txtRefundAmt", "300.00"}, {"hdnedit", "S"},
+            {"DdlType", "2"}, {"txtInstrumentNo", "4111"}, {"txtDateOnInstrument", "01/01/2030"}, {"txtBankName", "A Holder"}, {"ddlSwipe", "HDF,SW2"}}
+        browser.PostBack("/OP/AdvanceRefund.aspx?Module=OP", browser.GetPage("/OP/AdvanceRefund.aspx?Module=OP"), "btnadvsav", entry)
+        Dim rfslno = Db.Value("SELECT rfc_slno FROM refund WHERE ar_slno = @p0 AND rfc_cacr = 'R' AND bkc_code = 'HDF' AND sw_code = 'SW2'", arSlno).ToString()
+
+        Dim page = browser.GetPage(Screen(rfslno))
+
+        Assert.Contains("<option selected=""selected"" value=""HDF,SW2"">", page)
+        Assert.Contains(">Credit Card No</label>", page)
+        Assert.Contains("$('#trSwipe').show();", page)
+    End Sub
+
+    <Fact>
     Public Sub DeleteIsHiddenWithoutTheDeleteRight()
         Dim userCode = "U" & Site.Unique()
         Db.Value("INSERT INTO userrights (us_code, mh_code, urc_module, urc_menuid, urc_add) VALUES (@p0, '01', 'OP', 'ADVANCEREFUND', 'Y')", userCode)
