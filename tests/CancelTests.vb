@@ -36,9 +36,9 @@ Public Class CancelTests
         Dim advNo = Db.NewAdvanceNo()
         Dim arSlno = Db.AddAdvance(advNo, 1000)
         Dim browser As New Site()
-        Dim entry As New Dictionary(Of String, String) From {
-            {"txtadvanceID", advNo}, {"hdnarslno", arSlno}, {"hidPtno", "T" & arSlno.Substring(2)}, {"txtRefundAmt", "300.00"}, {"hdnedit", "S"},
-            {"DdlType", "2"}, {"txtInstrumentNo", "4111"}, {"txtDateOnInstrument", "01/01/2030"}, {"txtBankName", "A Holder"}, {"ddlSwipe", "HDF,SW2"}}
+        Dim entry = SaveTests.Entry(advNo, arSlno, "300.00", "S")
+        entry("DdlType") = "2" : entry("txtInstrumentNo") = "4111" : entry("txtDateOnInstrument") = "01/01/2030"
+        entry("txtBankName") = "A Holder" : entry("ddlSwipe") = "HDF,SW2"
         browser.PostBack("/OP/AdvanceRefund.aspx?Module=OP", browser.GetPage("/OP/AdvanceRefund.aspx?Module=OP"), "btnadvsav", entry)
         Dim rfslno = Db.Value("SELECT rfc_slno FROM refund WHERE ar_slno = @p0 AND rfc_cacr = 'R' AND bkc_code = 'HDF' AND sw_code = 'SW2'", arSlno).ToString()
 

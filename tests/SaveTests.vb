@@ -5,7 +5,7 @@ Public Class SaveTests
     Private Const Screen As String = "/OP/AdvanceRefund.aspx?Module=OP"
 
     ' What the page's script keeps in the form once the advance is looked up, and the refund entered.
-    Private Shared Function Entry(advNo As String, arSlno As String, amount As String, Optional edit As String = "") As Dictionary(Of String, String)
+    Friend Shared Function Entry(advNo As String, arSlno As String, amount As String, Optional edit As String = "") As Dictionary(Of String, String)
         Return New Dictionary(Of String, String) From {
             {"txtadvanceID", advNo}, {"hdnarslno", arSlno}, {"hidPtno", "T" & arSlno.Substring(2)}, {"hidAdvdate", DateTime.Today.ToString("dd/MM/yyyy")},
             {"txtRefundAmt", amount}, {"DdlType", "0"}, {"hdnedit", edit}}
