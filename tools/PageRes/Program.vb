@@ -29,10 +29,8 @@ Module Program
         Dim errors As Integer = 0
         For i = 1 To pieces.Length - 2 Step 2
             Dim offset = CInt(pieces(i))
-            Dim text = Encoding.ASCII.GetBytes(pieces(i + 1))
-            If sizes.ContainsKey(offset) AndAlso text.Length < sizes(offset) Then
-                text = Encoding.ASCII.GetBytes(pieces(i + 1).Insert(pieces(i + 1).LastIndexOf(vbLf) + 1, New String(" "c, sizes(offset) - text.Length)))
-            End If
+            Dim piece = pieces(i + 1)
+            Dim text = Encoding.ASCII.GetBytes(piece)
             If Not sizes.ContainsKey(offset) Then
                 Console.Error.WriteLine("error: the designer has no piece at offset " & offset)
                 errors += 1
@@ -40,6 +38,7 @@ Module Program
                 Console.Error.WriteLine("error: piece " & offset & " is " & text.Length & " bytes, more than its size " & sizes(offset))
                 errors += 1
             Else
+                text = Encoding.ASCII.GetBytes(piece.Insert(piece.LastIndexOf(vbLf) + 1, New String(" "c, sizes(offset) - text.Length)))
                 Array.Copy(text, 0, data, offset, text.Length)
             End If
         Next
