@@ -61,6 +61,17 @@ Public Class CancelTests
     End Sub
 
     <Fact>
+    Public Sub ACancelThatFindsNoRefundWritesNoAuditRow()
+        Dim reason = "Nothing " & Site.Unique()
+        Dim browser As New Site()
+
+        Dim refused = browser.PostBack(Screen(""), browser.GetPage(Screen("")), "btnadvsav", New Dictionary(Of String, String) From {{"hdnedit", "D"}, {"hdnrefslno", "RNOSUCH"}, {"hdnreason", reason}, {"hdnauthcode", "MD"}})
+
+        Assert.Contains("Data cannot be deleted", refused)
+        Assert.Equal(0L, CLng(Db.Value("SELECT COUNT(*) FROM applog WHERE apc_reason = @p0", reason & " Authority: MD")))
+    End Sub
+
+    <Fact>
     Public Sub ARefundWhoseCounterCashIsClosedIsNotCancelled()
         Dim rfslno = Db.AddRefund(Db.AddAdvance(Db.NewAdvanceNo(), 1000), 250)
         Db.Value("UPDATE refund SET rfd_date = now() - interval '30 days' WHERE rfc_slno = @p0", rfslno)

@@ -49,7 +49,7 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         ' Mode S saves the refund (and marks request refid refunded when isReqAuth); an amount above the
-        ' advance's balance is refused. Mode D cancels the refund and writes the audit log row.
+        ' advance's balance is refused. Mode D cancels the refund and, when it cancelled one, writes the audit log row.
         Public Function SaveRefundEntry(refund As OPRefundDto, applog As ApplogDto, mode As String, isReqAuth As Boolean, refid As String) As Boolean
             Using connection = DataAccess.Connect(), transaction = connection.BeginTransaction()
                 Dim saved As Integer
@@ -63,7 +63,7 @@ Namespace Cylaza.Mediware.CAS.Core
                     If isReqAuth Then DataAccess.Command(connection, "UPDATE refundreqmast SET rfc_refunded = 'Y' WHERE rrc_slno = @p0", refid).ExecuteNonQuery()
                 ElseIf mode = "D" Then
                     saved = DataAccess.Command(connection, "UPDATE refund SET rfc_cancel = @p1, rfc_ccauthcode = @p2 WHERE rfc_slno = @p0", refund.RFC_SLNO, refund.RFC_CANCEL, refund.RFC_CCAUTHCODE).ExecuteNonQuery()
-                    DataAccess.Command(connection, "INSERT INTO applog (apc_module, apc_docno, apd_docdate, apc_type, apc_before, apc_after, apc_action, pt_no, us_code, apc_reason, created_us_code, apc_mhcode, apc_machine, apc_modulefrom)" &
+                    If saved > 0 Then DataAccess.Command(connection, "INSERT INTO applog (apc_module, apc_docno, apd_docdate, apc_type, apc_before, apc_after, apc_action, pt_no, us_code, apc_reason, created_us_code, apc_mhcode, apc_machine, apc_modulefrom)" &
                         " VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13)",
                         applog.APC_MODULE, applog.APC_DOCNO, applog.APD_DOCDATE, applog.APC_TYPE, applog.APC_BEFORE, applog.APC_AFTER, applog.APC_ACTION, applog.PT_NO, applog.US_CODE, applog.APC_REASON,
                         applog.CREATED_US_CODE, applog.apc_mhcode, applog.APC_MACHINE, applog.APC_MODULEFROM).ExecuteNonQuery()
