@@ -782,7 +782,6 @@ Public Class OP_AdvanceRefund
         Dim refslno As String = OPRefundBLL.GetRefSlNo(DateTime.Now.Year, Session("HoCode").ToString).Remove(0, 2)
         refslno = refslno.Insert(0, Session("HoCode").ToString)
         OpRefundDto.RFC_SLNO = refslno
-        hdnrefslno.Value = refslno
         OpRefundDto.AR_SLNO = hdnarslno.Value
         OpRefundDto.RFC_FINYEAR = hdnFinYear.Value
         OpRefundDto.US_CODE = Session("UserCode").ToString
@@ -802,6 +801,7 @@ Public Class OP_AdvanceRefund
         End If
 
         _result = OPRefundBLL.SaveRefundEntry(OpRefundDto, Applogdto, hdnedit.Value, IsReqAuth, refid)
+        hdnrefslno.Value = refslno
         Return _result
 
     End Function

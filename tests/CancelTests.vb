@@ -68,7 +68,7 @@ Public Class CancelTests
         Dim refused = browser.PostBack(Screen(""), browser.GetPage(Screen("")), "btnadvsav", New Dictionary(Of String, String) From {{"hdnedit", "D"}, {"hdnrefslno", "RNOSUCH"}, {"hdnreason", reason}, {"hdnauthcode", "MD"}})
 
         Assert.Contains("Data cannot be deleted", refused)
-        Assert.Equal(0L, CLng(Db.Value("SELECT COUNT(*) FROM applog WHERE apc_reason = @p0", reason & " Authority: MD")))
+        Assert.Equal(0L, Db.Value("SELECT COUNT(*) FROM applog WHERE apc_reason = @p0", reason & " Authority: MD"))
     End Sub
 
     <Fact>

@@ -56,6 +56,7 @@ Public Class SaveTests
 
         Dim refused = browser.PostBack(Screen, page, "btnadvsav", Entry(advNo, arSlno, "600.01", "S"))
         Assert.Contains("Insufficent amount for doing this refund", refused)
+        Assert.Contains("<input name=""hdnrefslno"" id=""hdnrefslno"" type=""hidden"" />", refused)
     End Sub
 
     <Fact>
