@@ -268,7 +268,7 @@ Public Class OP_AdvanceRefund
         End Try
     End Function
 
-    <WebMethod()>
+    <WebMethod(EnableSession:=True)>
     Public Shared Function GetAdvance(paramData As Dictionary(Of String, String)) As Dictionary(Of String, String)
 
 
@@ -297,6 +297,7 @@ Public Class OP_AdvanceRefund
         Dim _validateAdvanceRefundReq As Boolean = False
 
         Try
+            If System.Web.HttpContext.Current.Session("UserCode") Is Nothing OrElse paramData("hocode") <> System.Web.HttpContext.Current.Session("HoCode").ToString Then Return Nothing
             _hospitalDto = _hospitalBL.Retrieve(Criteria)(0)
             decimalCount = Val(_hospitalDto.HospitalDecimal)
 

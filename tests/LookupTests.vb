@@ -25,6 +25,8 @@ Public Class LookupTests
         Assert.Equal("1,000.00", answer("advamt"))
         Assert.Equal("700.00", answer("balamt"))
         Assert.Equal("", answer("msg"))
+        Assert.Null(GetAdvance(New Site(""), CInt(advNo).ToString()))
+        Assert.Null(GetAdvance(New Site("CASH1", "02"), CInt(advNo).ToString()))
     End Sub
 
     <Fact>
