@@ -221,7 +221,7 @@ Public Class OP_AdvanceRefund
 
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
-
+            _genFun.RunScript(Me, "ShowError('Error','Failed to load data');", True)
 
         End Try
 
