@@ -115,10 +115,10 @@ Public Class OP_AdvanceRefund
                 txtadvanceID.Focus()
 
                 Dim _billingBLL As New BillingBLL
-                Dim dt_Authority As New DataTable
-                dt_Authority = _billingBLL.GetAssameBillType(Session("HoCode"))
-                If dt_Authority.Rows.Count > 0 Then
-                    hdnUserShift.Value = dt_Authority.Rows(0)("MHC_USERCASHSHIFT") & ""
+                Dim dtBillType As New DataTable
+                dtBillType = _billingBLL.GetAssameBillType(Session("HoCode"))
+                If dtBillType.Rows.Count > 0 Then
+                    hdnUserShift.Value = dtBillType.Rows(0)("MHC_USERCASHSHIFT") & ""
                 End If
 
                 If _HospitalDt IsNot Nothing AndAlso _HospitalDt.Rows.Count > 0 Then
@@ -239,24 +239,24 @@ Public Class OP_AdvanceRefund
     End Sub
 
     Private Function GetFinYear() As String
-        Dim objOperationTheatreBLL As New OPRefundBLL
+        Dim objOPRefundBLL As New OPRefundBLL
         Dim FinYr As String = ""
         Dim currDate As Date
-        Dim FnyrSt As String
-        Dim refdate As New DateTime
+        Dim refDatestring As String
+        Dim refDateValue As New DateTime
         Try
-            FnyrSt = (CDate(objOperationTheatreBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
-            If FnyrSt <> "" Then
-                _genFun.ConvertToDate(FnyrSt, refdate, "dd/MM/yyyy")
+            refDatestring = (CDate(objOPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+            If refDatestring <> "" Then
+                _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
             Else
-                FnyrSt = DateTime.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
-                _genFun.ConvertToDate(FnyrSt, refdate, "dd/MM/yyyy")
+                refDatestring = DateTime.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
             End If
-            currDate = refdate
-            Dim FinCurMonth As Integer = CInt(objOperationTheatreBLL.GetHON_FMONTH)
-            If FinCurMonth = 1 Then
+            currDate = refDateValue
+            Dim FinStartMonth As Integer = CInt(objOPRefundBLL.GetHON_FMONTH)
+            If FinStartMonth = 1 Then
                 FinYr = currDate.Year
-            ElseIf Val(currDate.Month) >= FinCurMonth Then
+            ElseIf Val(currDate.Month) >= FinStartMonth Then
                 FinYr = currDate.ToString("yy") & (Convert.ToInt64(currDate.ToString("yy")) + 1).ToString()
             Else
                 FinYr = (Convert.ToInt64(currDate.ToString("yy")) - 1).ToString() & currDate.ToString("yy")
@@ -275,7 +275,7 @@ Public Class OP_AdvanceRefund
         Dim OPRefundBLL As New OPRefundBLL
         Dim advNo As String = ""
         Dim arSlno As String = ""
-        Dim RefDate As DateTime
+        Dim AdvanceDateValue As DateTime
         Dim AdvanceDate As String
 
         Dim response As New Dictionary(Of String, String)
@@ -292,7 +292,7 @@ Public Class OP_AdvanceRefund
         Dim _billbll As New BillingBLL
         Dim decimalCount As Decimal
 
-        Dim Module1 As String = ""
+        Dim moduleColumn As String = ""
 
         Dim _validateAdvanceRefundReq As Boolean = False
 
@@ -311,7 +311,7 @@ Public Class OP_AdvanceRefund
             If arSlno = "" Then
 
                 AdvanceDate = paramData("ardDate")
-                Call _genFun.ConvertToDate(AdvanceDate, RefDate, "dd/MM/yyyy")
+                Call _genFun.ConvertToDate(AdvanceDate, AdvanceDateValue, "dd/MM/yyyy")
 
             End If
 
@@ -324,16 +324,16 @@ Public Class OP_AdvanceRefund
             End If
 
             If paramData("module") = "OP" Then
-                Module1 = "OPC_OP"
+                moduleColumn = "OPC_OP"
             ElseIf paramData("module") = "IP" Then
-                Module1 = "OPC_IP"
+                moduleColumn = "OPC_IP"
             ElseIf paramData("module") = "BL" Then
-                Module1 = "OPC_BILL"
+                moduleColumn = "OPC_BILL"
             ElseIf paramData("module") = "PB" Then
-                Module1 = "OPC_PHARM"
+                moduleColumn = "OPC_PHARM"
             End If
 
-            Dtadvance = OPRefundBLL.GetPatientInfo(advNo, paramData("hocode"), arSlno, RefDate, Module1)
+            Dtadvance = OPRefundBLL.GetPatientInfo(advNo, paramData("hocode"), arSlno, AdvanceDateValue, moduleColumn)
 
             If Dtadvance.Rows.Count > 0 Then
 
@@ -475,12 +475,12 @@ Public Class OP_AdvanceRefund
 
     Private Sub LoadRefund(ByVal rfslno As String)
 
-        Dim advancebll As New OPRefundBLL
+        Dim refundbll As New OPRefundBLL
         Dim dtadvance As New DataTable
 
         Try
 
-            dtadvance = advancebll.RefundDetails(rfslno)
+            dtadvance = refundbll.RefundDetails(rfslno)
 
             If dtadvance.Rows.Count > 0 Then
 
@@ -611,10 +611,10 @@ Public Class OP_AdvanceRefund
             txtDateOnInstrument.Text = txtDateOnInstrument.Text.Replace("'", "").Trim
             txtBankName.Text = txtBankName.Text.Replace("'", "").Trim
 
-            Dim newadmission As New InPatientBLL
+            Dim _inPatientBLL As New InPatientBLL
             Dim adbll As New IPAdmissionBLL
 
-            Dim ipNo As String = If(newadmission.GetCurrentIpNumber(hidPtno.Value, Session("HoCode").ToString()) = "N", adbll.GetDischargedIpNumber(hidPtno.Value, Session("HoCode").ToString()), newadmission.GetCurrentIpNumber(hidPtno.Value, Session("HoCode").ToString()))
+            Dim ipNo As String = If(_inPatientBLL.GetCurrentIpNumber(hidPtno.Value, Session("HoCode").ToString()) = "N", adbll.GetDischargedIpNumber(hidPtno.Value, Session("HoCode").ToString()), _inPatientBLL.GetCurrentIpNumber(hidPtno.Value, Session("HoCode").ToString()))
             If ipNo = "N" Then
                 ipNo = ""
             End If
@@ -899,7 +899,7 @@ Public Class OP_AdvanceRefund
             Dim _AdvDate As New DateTime
             Dim Adv_Date As String = ""
             Dim ID_instrumentDate As String = ""
-            Dim IDInstrumentDate_insrhidden As New DateTime
+            Dim EnteredInstrumentDate As New DateTime
 
             If txtadvanceID.Text.Replace("'", "").Trim() = "" Then
                 _genFun.RunScript(Me, "ShowError('Warning','Enter advance #');", False)
@@ -955,9 +955,9 @@ Public Class OP_AdvanceRefund
                 Call _genFun.ConvertToDate(Adv_Date, _AdvDate, "dd/MM/yyyy")
 
                 ID_instrumentDate = txtDateOnInstrument.Text.Replace("'", "").Trim()
-                Call _genFun.ConvertToDate(ID_instrumentDate, IDInstrumentDate_insrhidden, "dd/MM/yyyy")
+                Call _genFun.ConvertToDate(ID_instrumentDate, EnteredInstrumentDate, "dd/MM/yyyy")
 
-                If IDInstrumentDate_insrhidden < _AdvDate Then
+                If EnteredInstrumentDate < _AdvDate Then
                     _genFun.RunScript(Me, "ShowError('Warning','Date cannot be less than advance date');", False)
                     GetAdvanceAfEntry()
                     txtDateOnInstrument.Focus()
@@ -998,7 +998,7 @@ Public Class OP_AdvanceRefund
         Dim OPRefundBLL As New OPRefundBLL
         Dim advNo As String = ""
         Dim arSlno As String = ""
-        Dim RefDate As DateTime
+        Dim AdvanceDateValue As DateTime
         Dim AdvanceDate As String
 
         Dim response As New Dictionary(Of String, String)
@@ -1011,7 +1011,7 @@ Public Class OP_AdvanceRefund
         Dim _settings As New SettingsBLL
         Dim _Hospsettings As New HospitalSettingsDto
         Dim decimalCount As Decimal
-        Dim Module1 As String = ""
+        Dim moduleColumn As String = ""
         _Hospsettings = _settings.GetHospitalSettings()
         Try
             _hospitalDto = _hospitalBL.Retrieve(Criteria)(0)
@@ -1020,18 +1020,18 @@ Public Class OP_AdvanceRefund
             advNo = txtadvanceID.Text.PadLeft(6, "0")
             If arSlno = "" Then
                 AdvanceDate = txtArddate.Text
-                Call _genFun.ConvertToDate(AdvanceDate, RefDate, "dd/MM/yyyy")
+                Call _genFun.ConvertToDate(AdvanceDate, AdvanceDateValue, "dd/MM/yyyy")
             End If
             If Request("Module") = "OP" Then
-                Module1 = "OPC_OP"
+                moduleColumn = "OPC_OP"
             ElseIf Request("Module") = "IP" Then
-                Module1 = "OPC_IP"
+                moduleColumn = "OPC_IP"
             ElseIf Request("Module") = "BL" Then
-                Module1 = "OPC_BILL"
+                moduleColumn = "OPC_BILL"
             ElseIf Request("Module") = "PB" Then
-                Module1 = "OPC_PHARM"
+                moduleColumn = "OPC_PHARM"
             End If
-            Dtadvance = OPRefundBLL.GetPatientInfo(advNo, Session("HoCode"), arSlno, RefDate, Module1)
+            Dtadvance = OPRefundBLL.GetPatientInfo(advNo, Session("HoCode"), arSlno, AdvanceDateValue, moduleColumn)
 
             If Dtadvance.Rows.Count > 0 Then
                 If FormatNumber(Dtadvance.Rows(0)("balance").ToString, decimalCount) <> 0 Then
@@ -1120,25 +1120,25 @@ Public Class OP_AdvanceRefund
 
         Dim sb As New System.Text.StringBuilder
 
-        Dim UsCode As UserRightsDto = New UserRightsDto()
+        Dim userRights As UserRightsDto = New UserRightsDto()
         Dim uspfdal As New UserProfileDAL
         Dim unique As String
 
         unique = Request("Module")
-        UsCode = uspfdal.GetUserRightsByUniqueid(Session("UserCode"), unique, "ADVANCEREFUND", Session("HoCode"))
+        userRights = uspfdal.GetUserRightsByUniqueid(Session("UserCode"), unique, "ADVANCEREFUND", Session("HoCode"))
 
         '******canedit
 
         If hdnrefslno.Value <> "" Then
 
-            If UsCode.Delete = True Then
+            If userRights.Delete = True Then
                 btDelete.Visible = True
             Else
                 btDelete.Visible = False
             End If
 
         Else
-            If UsCode.Add = True Then
+            If userRights.Add = True Then
                 btSave.Visible = True
             Else
                 btSave.Visible = False

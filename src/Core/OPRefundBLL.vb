@@ -26,12 +26,12 @@ Namespace Cylaza.Mediware.CAS.Core
 
         ' The advance by its serial, or by its number and date, within the hospital, among the advances
         ' whose counter has moduleColumn (OPC_OP, OPC_IP, OPC_BILL or OPC_PHARM) set; any counter when it is empty.
-        Public Function GetPatientInfo(advNo As String, hocode As String, arSlno As String, refDate As DateTime, moduleColumn As String) As DataTable
+        Public Function GetPatientInfo(advNo As String, hocode As String, arSlno As String, advanceDate As DateTime, moduleColumn As String) As DataTable
             Dim sql = "SELECT a.ar_slno, a.ar_no, a.ard_date, a.arn_amount, a.arn_cash, a.arn_cheque, a.arn_card, a.arc_description, " & PatientColumns & ", p.ptc_patientimagename AS ptphoto, " & Balance & " AS balance" &
                 " FROM advance a JOIN patient p ON p.pt_no = a.pt_no JOIN counter c ON c.cn_code = a.cn_code WHERE a.mh_code = @p0"
             sql &= If(arSlno <> "", " AND a.ar_slno = @p1", " AND a.ar_no = @p2 AND a.ard_date::date = @p3")
             If moduleColumn <> "" Then sql &= " AND c." & moduleColumn & " = 'Y'"
-            Return DataAccess.GetTable(sql, hocode, arSlno, advNo.PadLeft(6, "0"c), refDate.Date)
+            Return DataAccess.GetTable(sql, hocode, arSlno, advNo.PadLeft(6, "0"c), advanceDate.Date)
         End Function
 
         ' The refund with its advance and patient.
