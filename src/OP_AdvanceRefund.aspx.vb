@@ -136,7 +136,7 @@ Public Class OP_AdvanceRefund
                 hidDecimal.Value = decimalCount
 
                 genClass.RunScript(Me, "$('#btnPrint').attr('disabled', 'disabled'); $('#btDelete').attr('disabled', 'disabled');", True)
-                Dim refDatestring As String = (CDate(OPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                Dim refDatestring As String = OPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                 Dim refDateValue As New DateTime
                 If refDatestring <> "" Then
                     _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
@@ -189,7 +189,7 @@ Public Class OP_AdvanceRefund
 
                         txtadvanceID.Enabled = False
                         txtRefundAmt.Disabled = True
-                        LoadRefundRequest(Request("ArSlno").ToString.Trim, Request("RRC_SLNO").ToString.Trim)
+                        LoadRefundRequest(Request("ArSlno").Trim, Request("RRC_SLNO").Trim)
                         btnCancel.Disabled = True
                     End If
 
@@ -200,7 +200,7 @@ Public Class OP_AdvanceRefund
                 balamt.InnerText = 0
 
                 If Request("rfslno") <> "" Then
-                    LoadRefund(Request("rfslno").ToString)
+                    LoadRefund(Request("rfslno"))
                 End If
 
             End If
@@ -245,7 +245,7 @@ Public Class OP_AdvanceRefund
         Dim refDatestring As String
         Dim refDateValue As New DateTime
         Try
-            refDatestring = (CDate(objOPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+            refDatestring = objOPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
             If refDatestring <> "" Then
                 _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
             Else
@@ -253,10 +253,10 @@ Public Class OP_AdvanceRefund
                 _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
             End If
             currDate = refDateValue
-            Dim FinStartMonth As Integer = CInt(objOPRefundBLL.GetHON_FMONTH)
+            Dim FinStartMonth As Integer = objOPRefundBLL.GetHON_FMONTH()
             If FinStartMonth = 1 Then
                 FinYr = currDate.Year
-            ElseIf Val(currDate.Month) >= FinStartMonth Then
+            ElseIf currDate.Month >= FinStartMonth Then
                 FinYr = currDate.ToString("yy") & (Convert.ToInt64(currDate.ToString("yy")) + 1).ToString()
             Else
                 FinYr = (Convert.ToInt64(currDate.ToString("yy")) - 1).ToString() & currDate.ToString("yy")
@@ -339,7 +339,7 @@ Public Class OP_AdvanceRefund
 
                 If (FormatNumber(Dtadvance.Rows(0)("balance").ToString, decimalCount) <> 0) Or paramData("mode") = "D" Then
 
-                    response.Add("adno", advNo.ToString) ' Adding a row to Dictionaly
+                    response.Add("adno", advNo) ' Adding a row to Dictionaly
                     response.Add("ptno", Dtadvance.Rows(0)("PT_NO").ToString) ' Adding a row to Dictionaly
                     If Dtadvance.Rows(0)("PtPhoto").ToString <> "" Then
                         response.Add("photo", _Hospsettings.WebImagePath & "\PatientPhoto\" & Dtadvance.Rows(0)("PtPhoto").ToString)
@@ -393,7 +393,7 @@ Public Class OP_AdvanceRefund
                     response.Add("balamt", FormatNumber(Dtadvance.Rows(0)("balance").ToString, decimalCount)) ' Adding a row to Dictionaly
                     response.Add("descr", Dtadvance.Rows(0)("arc_description").ToString) ' Adding a row to Dictionaly
                     response.Add("arslno", Dtadvance.Rows(0)("AR_SLNO").ToString)
-                    Dim refDatestring As String = (CDate(OPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                    Dim refDatestring As String = OPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     Dim refDateValue As New DateTime
                     If refDatestring <> "" Then
                         _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
@@ -435,7 +435,7 @@ Public Class OP_AdvanceRefund
                     response.Add("ArnCard", IIf(IsDBNull(Dtadvance.Rows(0)("ARN_CARD")), "0", Dtadvance.Rows(0)("ARN_CARD").ToString))
 
                 Else
-                    response.Add("adno", advNo.ToString) ' Adding a row to Dictionaly
+                    response.Add("adno", advNo) ' Adding a row to Dictionaly
                     response.Add("photo", "../img/nophoto.png") ' Adding a row to Dictionaly
                     response.Add("msg", "No balance amount to return")
 
@@ -640,7 +640,7 @@ Public Class OP_AdvanceRefund
                     Clear()
 
 
-                    Dim refDatestring As String = (CDate(OPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                    Dim refDatestring As String = OPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     Dim refDateValue As New DateTime
                     If refDatestring <> "" Then
                         _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
@@ -670,7 +670,7 @@ Public Class OP_AdvanceRefund
 
                 Call _genFun.ConvertToDate(refdate.InnerText, Rdate, "dd/MM/yyyy")
 
-                'Cash close confitmation
+                'Cash close confirmation
                 If Request("Module") = "OP" Then
                     Dtcheck = OPRefundBLL.GetOPdaycloseRefAdvance(hdnrefslno.Value, Session("OpCounter").ToString)
 
@@ -699,7 +699,7 @@ Public Class OP_AdvanceRefund
 
                         Clear()
 
-                        Dim refDatestring As String = (CDate(OPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                        Dim refDatestring As String = OPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                         If refDatestring <> "" Then
                             _genFun.ConvertToDate(refDatestring, Rdate, "dd/MM/yyyy")
                         Else
@@ -745,7 +745,7 @@ Public Class OP_AdvanceRefund
 
         OpRefundDto.Ip_No = ipNo
         OpRefundDto.RFN_AMT = FormatNumber(Val(txtRefundAmt.Value), decimalCount)
-        Select Case DdlType.SelectedValue.ToString
+        Select Case DdlType.SelectedValue
             Case "0"
                 OpRefundDto.RFC_CACR = "C"
             Case "1"
@@ -759,7 +759,7 @@ Public Class OP_AdvanceRefund
         OpRefundDto.RFC_BANK = IIf(txtBankName.Text <> "", txtBankName.Text, "")
         OpRefundDto.Bkc_Code = ddlBank.SelectedValue
         If ddlSwipe.SelectedValue <> "0" Then
-            Dim Code As String() = ddlSwipe.SelectedValue.ToString().Split(",")
+            Dim Code As String() = ddlSwipe.SelectedValue.Split(",")
             If Code.Length > 0 Then
                 If Code(0) <> "" Then
                     OpRefundDto.Bkc_Code = Code(0)
@@ -798,7 +798,7 @@ Public Class OP_AdvanceRefund
 
         If Request("ReqType") = "PendAdv" Then
             IsReqAuth = True
-            refid = Request("RRC_SLNO").ToString.Trim
+            refid = Request("RRC_SLNO").Trim
         End If
 
         _result = OPRefundBLL.SaveRefundEntry(OpRefundDto, Applogdto, hdnedit.Value, IsReqAuth, refid)
@@ -1001,7 +1001,6 @@ Public Class OP_AdvanceRefund
         Dim AdvanceDateValue As DateTime
         Dim AdvanceDate As String
 
-        Dim response As New Dictionary(Of String, String)
         Dim Dtadvance As New DataTable
 
         Dim _hospitalDto As New HospitalDto
@@ -1080,7 +1079,7 @@ Public Class OP_AdvanceRefund
                         imgPhoto.Src = "../img/nophoto.png"
                     End If
 
-                    Dim refDatestring As String = (CDate(OPRefundBLL.GetRefDate)).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                    Dim refDatestring As String = OPRefundBLL.GetRefDate().ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     Dim refDateValue As New DateTime
                     If refDatestring <> "" Then
                         _genFun.ConvertToDate(refDatestring, refDateValue, "dd/MM/yyyy")
@@ -1109,16 +1108,11 @@ Public Class OP_AdvanceRefund
 
     Private Sub EditDelRights()
 
-        Dim menunewbll As New MenuBLL
-        Dim dtAccess As New DataTable
 
-        Dim _errormsg As String = ""
         If hdnrefslno.Value <> "" Then
             btDelete.Visible = False
             btSave.Visible = False
         End If
-
-        Dim sb As New System.Text.StringBuilder
 
         Dim userRights As UserRightsDto = New UserRightsDto()
         Dim uspfdal As New UserProfileDAL
