@@ -1108,7 +1108,6 @@ Public Class OP_AdvanceRefund
 
     Private Sub EditDelRights()
 
-
         If hdnrefslno.Value <> "" Then
             btDelete.Visible = False
             btSave.Visible = False
